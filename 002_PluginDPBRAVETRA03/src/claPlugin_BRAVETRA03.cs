@@ -8,7 +8,7 @@ using System.Linq;
 using System.Text;
 using System.Text.RegularExpressions;
 using System.Windows.Forms;
-using CalreVo.Kernel;
+using VoluSoft.Kernel;
 
 namespace Plugin_DP_BRAVETRA_03
 {

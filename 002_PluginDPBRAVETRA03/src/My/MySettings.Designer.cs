@@ -1,0 +1,12 @@
+namespace Plugin_DP_BRAVETRA_03.My
+{
+    internal sealed partial class MySettings : global::System.Configuration.ApplicationSettingsBase
+    {
+        private static MySettings defaultInstance = (MySettings)global::System.Configuration.ApplicationSettingsBase.Synchronized(new MySettings());
+
+        public static MySettings Default
+        {
+            get { return defaultInstance; }
+        }
+    }
+}
