@@ -157,6 +157,7 @@ Public Class claPlugin_BRAVETRA04
             _Message = "[Traitement - Tache #" & oTache.Identifiant & "] " & ex.Message
             If _blnFichier_Ouvert Then
                 _sw.Close()
+                IO.File.Delete(_FileName)
             End If
             Return
         End Try

@@ -252,6 +252,7 @@ namespace Plugin_DP_BRAVETRA_03
                 if (_blnFichier_Ouvert == true)
                 {
                     _sw.Close();
+                    File.Delete(_FileName);
                 }
                 return;
             }
