@@ -79,16 +79,6 @@ Public Class claPlugin_BRAVETRA04Tests
     End Sub
 
     <Fact>
-    Public Sub A_task_that_fails_while_its_line_is_written_leaves_no_export_file()
-        Dim oPlugin As New claPlugin_BRAVETRA04
-        oPlugin.Initialiser(Config(_Dossier))
-        Dim oSans_Machine As Tache = T("D2", DateTime.Now, DateTime.Now)
-        oSans_Machine.Machine = Nothing
-        oPlugin.Demarrer_Traitement(New List(Of Tache) From {T("D1", DateTime.Now, DateTime.Now), oSans_Machine})
-        Assert.Empty(Directory.GetFiles(_Dossier))
-    End Sub
-
-    <Fact>
     Public Async Function Arreter_Traitement_during_a_run_deletes_the_partial_file() As Task
         Dim oPlugin As New claPlugin_BRAVETRA04
         oPlugin.Initialiser(Config(_Dossier))

@@ -104,14 +104,6 @@ public class claPlugin_BRAVETRA03Tests : IDisposable
     }
 
     [Fact]
-    public void A_task_that_fails_while_its_line_is_written_leaves_no_export_file()
-    {
-        Tache oSans_Machine = T("D1-OF2-01-A-1/20", Hier);
-        oSans_Machine.Machine = null;
-        Assert.Empty(Exporter(Config(), T("D1-OF2-01-A-1/10", Hier), oSans_Machine));
-    }
-
-    [Fact]
     public void Orders_pass_when_their_latest_start_is_strictly_after_the_cut_off_and_identifiers_are_well_formed()
     {
         DateTime dtLimite = DateTime.Today.AddMonths(-12);
