@@ -199,7 +199,7 @@ namespace Plugin_DP_BRAVETRA_03
             _FileName = Path.Combine(_oXMLConfig.Repertoire_Sortie, _oXMLConfig.Nom_Fichier);
 
             // Calcul de la date minimale de début de tâche pour faire le filtre sur l'ancienneté de l'OF
-            _Date_limite = Microsoft.VisualBasic.DateAndTime.Today.AddMonths(-_oXMLConfig.Nb_Mois_Anciennete);
+            _Date_limite = DateTime.Today.AddMonths(-_oXMLConfig.Nb_Mois_Anciennete);
 
             // Construction du dictionnaires des OF en cours
             try
@@ -516,7 +516,7 @@ namespace Plugin_DP_BRAVETRA_03
             if (_blnFichier_Ouvert == false)
             {
                 // Ouverture du ficher en écriture
-                _sw = new claCsvStreamWriter(_FileName, "|", System.Text.Encoding.GetEncoding(ENCODING), false);
+                _sw = new claCsvStreamWriter(_FileName, "|", Encoding.GetEncoding(ENCODING), false);
                 _sw.ReplaceSeparatorInValues = true;
                 _sw.ExtraLineEndSeparator = true;
                 _blnFichier_Ouvert = true;
@@ -674,7 +674,7 @@ namespace Plugin_DP_BRAVETRA_03
                 _Message = "Le répertoire n\'est pas renseigné.  Veuillez choisir un chemin valide.";
                 return false;
             }
-            if (Plugin_DP_BRAVETRA_03.My.MyProject.Computer.FileSystem.DirectoryExists(p_Repertoire_Sortie) == false)
+            if (My.MyProject.Computer.FileSystem.DirectoryExists(p_Repertoire_Sortie) == false)
             {
                 _Message = "Ce répertoire n\'existe pas.  Veuillez choisir un chemin valide.";
                 return false;
@@ -697,7 +697,7 @@ namespace Plugin_DP_BRAVETRA_03
                 _Message = "Veuillez renseigner le nom du fichier";
                 return false;
             }
-            foreach (object invalid in Path.GetInvalidFileNameChars())
+            foreach (char invalid in Path.GetInvalidFileNameChars())
             {
                 if (this._oXMLConfig.Nom_Fichier.Contains(invalid.ToString()))
                 {
