@@ -241,7 +241,7 @@ namespace Plugin_DP_BRAVETRA_03
 
                     if (f_Filtrer_Tache(oTache, out oOF) == true)
                     {
-                        f_Traiter_Tache(oTache, ref oOF);
+                        f_Traiter_Tache(oTache, oOF);
                     }
                 }
             }
@@ -496,7 +496,7 @@ namespace Plugin_DP_BRAVETRA_03
             return strEtat;
         }
 
-        private void f_Traiter_Tache(Tache p_tache, ref claOF p_OF)
+        private void f_Traiter_Tache(Tache p_tache, claOF p_OF)
         {
             string strIdentifiant;
             int lngNumero_operation = 0;
@@ -671,12 +671,12 @@ namespace Plugin_DP_BRAVETRA_03
             _Message = "";
             if (string.IsNullOrWhiteSpace(p_Repertoire_Sortie) == true)
             {
-                _Message = "Le répertoire n\'est pas renseigné.  Veuillez choisir un chemin valide.";
+                _Message = "Le répertoire n'est pas renseigné.  Veuillez choisir un chemin valide.";
                 return false;
             }
             if (My.MyProject.Computer.FileSystem.DirectoryExists(p_Repertoire_Sortie) == false)
             {
-                _Message = "Ce répertoire n\'existe pas.  Veuillez choisir un chemin valide.";
+                _Message = "Ce répertoire n'existe pas.  Veuillez choisir un chemin valide.";
                 return false;
             }
             // FileTools.CanWrite is given a file named temp.txt in the target directory to check
@@ -684,7 +684,7 @@ namespace Plugin_DP_BRAVETRA_03
             string NomFichierTemporaire = "temp.txt";
             if (FileTools.CanWrite(Path.Combine(p_Repertoire_Sortie, NomFichierTemporaire)) == false)
             {
-                _Message = "Les droits d\'écriture ne sont pas suffisants dans ce répertoire.  Veuillez choisir un chemin valide.";
+                _Message = "Les droits d'écriture ne sont pas suffisants dans ce répertoire.  Veuillez choisir un chemin valide.";
                 return false;
             }
             return true;
